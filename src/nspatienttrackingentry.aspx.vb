@@ -284,7 +284,7 @@ Partial Class NS_NSPatientTrackingEntry
                 Return False
             End If
             _NSPatientTrackingEntryDto.ShiftMastInOutStatus = "A"c
-            _NSPatientTrackingEntryDto.ShiftMastOutReason = txtReasonIn.Value.Replace("'", "''")
+            _NSPatientTrackingEntryDto.ShiftMastOutReason = txtReasonIn.Value
             If _NSPatientTrackingEntryBLL.SavePatientShiftIn(_NSPatientTrackingEntryDto) = True Then
                 ShowMessage("Data Saved Patient IN")
                 _genFun.RunScript(Me, "ShowError('Info','Data saved successfully');", False)

@@ -10,6 +10,7 @@
     <link href="../css/NSStyle.css" rel="stylesheet" type="text/css" />
     <link href="../jqueryui/css/cupertino/jquery-ui-1.10.0.custom.css" rel="stylesheet" type="text/css" />
     <link href="../CSS/jquery.datetimepicker.css" rel="stylesheet" type="text/css" />
+    <script type="text/javascript" src="../JScript/Jquery/jquery-1.9.1.js"></script>
             <script type="text/javascript" src="../JScript/Jquery/jquery-migrate-1.1.1.js"></script>
     <script type="text/javascript" src="../JScript/CommonValidation.js"></script>
     <script type="text/javascript" src="../js/jquery.table-editor.js"></script>
@@ -29,6 +30,7 @@
                 Processing.. Please Wait...</div>
         </ProgressTemplate>
         </asp:UpdateProgress>
+    <div id="divMessage" style="display:none;"></div>
            
     <div>
     <div style="width: 90%; float: left; margin-left:20px; margin-top:10px;">
@@ -117,6 +119,10 @@
 
                 <div id="div_trackingEntry" style="margin-top: 3px; height: 100%; box-sizing: border-box; width: 100%; padding: 10px;" class="LGBorder"
                     runat="server">
+                    <div>
+                        <a id="hrefOut" href="#">PATIENT OUT</a>
+                        <a id="hrefIn" href="#">PATIENT IN</a>
+                    </div>
                     <div>
                     <div style="width: 100%; height: 100%;  box-sizing: border-box; float: left;
                         padding: 10px; color: black;">

@@ -15,6 +15,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()> _
     Public Class ns_nspatienttrackingentry_aspx
         Inherits Global.NS_NSPatientTrackingEntry
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These fields are shared across all instances and filled by the first constructed page.
@@ -137,10 +138,10 @@ Namespace ASP
             parser.AddParsedSubObject(jqueryUiLink)
             Dim pickerLink As HtmlLink = __BuildControl__control9()
             parser.AddParsedSubObject(pickerLink)
-            ' Resource slices are contiguous and must not overlap: 0+11481=11481, 11481+824=12305,
-            ' 12305+1357=13662, and so on up to 16604+613=17217. Changing any static markup shifts
-            ' every later offset.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 11481, True))
+            ' Each resource slice is the byte offset and size of the static markup it stands for in
+            ' NSPatientTrackingEntry.aspx, which the build embeds as the string resource. Changing
+            ' the markup shifts every later offset.
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(851, 623, True))
             Return head
         End Function
 
@@ -408,7 +409,7 @@ Namespace ASP
             Dim parser As IParserAccessor = div
             ' This slice opens the inner div that holds the checkbox list, and the literal after
             ' the list closes it.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11481, 824, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6659, 69, True))
             Dim locationList As CheckBoxList = __BuildControlChkBxLstLocation()
             parser.AddParsedSubObject(locationList)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                </div>" & vbCrLf & "                            "))
@@ -489,16 +490,16 @@ Namespace ASP
             Dim parser As IParserAccessor = div
             ' Static markup slices and controls are interleaved, so the order of these calls is
             ' the order of the rendered HTML.
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12305, 1357, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5014, 523, True))
             Dim patientOutDiv As HtmlGenericControl = __BuildControl__control12()
             parser.AddParsedSubObject(patientOutDiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13662, 280, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(5889, 196, True))
             Dim reasonOutDiv As HtmlGenericControl = __BuildControlDiv2()
             parser.AddParsedSubObject(reasonOutDiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(13942, 283, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6359, 195, True))
             Dim locationDiv As HtmlGenericControl = __BuildControlDiv3()
             parser.AddParsedSubObject(locationDiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14225, 465, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(6877, 204, True))
             Dim patientInDiv As HtmlGenericControl = __BuildControlDiv1()
             parser.AddParsedSubObject(patientInDiv)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            <div class=""bedshift_popup_txt1"" style=""margin-left: 5px;"">" & vbCrLf & "                                Reason" & vbCrLf & "                            </div>" & vbCrLf & "                            "))
@@ -514,7 +515,7 @@ Namespace ASP
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Sub __BuildControl__control13(ByVal container As Control)
             Dim parser As IParserAccessor = container
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(14690, 1161, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(8403, 1084, True))
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()> _
@@ -692,7 +693,7 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "              " & vbCrLf & "              " & vbCrLf & "             " & vbCrLf & "                "))
             Dim trackingListDiv As HtmlGenericControl = __BuildControldiv_TrackingList()
             parser.AddParsedSubObject(trackingListDiv)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(15851, 340, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(11010, 113, True))
             Dim viewPrevious As HtmlInputButton = __BuildControlViewButton()
             parser.AddParsedSubObject(viewPrevious)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            </td>" & vbCrLf & "                             <td>" & vbCrLf & "                                 "))
@@ -704,7 +705,7 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            </td>" & vbCrLf & "                            <td>" & vbCrLf & "                                  "))
             Dim save As Button = __BuildControlbtSave()
             parser.AddParsedSubObject(save)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16191, 413, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(12095, 155, True))
         End Sub
 
         <System.Diagnostics.DebuggerNonUserCode()> _
@@ -732,7 +733,7 @@ Namespace ASP
             parser.AddParsedSubObject(New LiteralControl(" " & vbCrLf & vbCrLf & "       "))
             Dim progress As UpdateProgress = __BuildControldivLoadMessage()
             parser.AddParsedSubObject(progress)
-            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(16604, 613, True))
+            parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(1891, 349, True))
             Dim patientId As HtmlGenericControl = __BuildControldivLbl_pId()
             parser.AddParsedSubObject(patientId)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                    </td>" & vbCrLf & "                    <td>" & vbCrLf & "                        Patient Name" & vbCrLf & "                    </td>" & vbCrLf & "                    <td>" & vbCrLf & "                             "))
