@@ -15,6 +15,15 @@ build() {
     cp -r src/site/. build/site/
     cp src/bin/Debug/net48/*.dll build/site/bin/
     cp src/ASP/NSPatientTrackingEntry.aspx build/site/NS/
+    npm ci --no-audit --no-fund --silent
+    mkdir -p build/site/JScript/Jquery build/site/CSS
+    cp node_modules/jquery/jquery.js build/site/JScript/Jquery/jquery-1.9.1.js
+    # The picker with its helper libraries, as its own full build joins them, but with the date
+    # formatter that npm serves: the one inside the full build parses "10 PM" as 21:00.
+    cat node_modules/php-date-formatter/js/php-date-formatter.js \
+        node_modules/jquery-datetimepicker/jquery.datetimepicker.js \
+        node_modules/jquery-mousewheel/jquery.mousewheel.js > build/site/JScript/jquery.datetimepicker.js
+    cp node_modules/jquery-datetimepicker/jquery.datetimepicker.css build/site/CSS/
 }
 
 database() {
@@ -23,7 +32,7 @@ database() {
 SELECT 'CREATE ROLE cas LOGIN PASSWORD ''cas''' WHERE NOT EXISTS (SELECT FROM pg_roles WHERE rolname = 'cas')\gexec
 SELECT 'CREATE DATABASE patienttracking OWNER cas' WHERE NOT EXISTS (SELECT FROM pg_database WHERE datname = 'patienttracking')\gexec
 SQL
-    PGPASSWORD=cas psql -h 127.0.0.1 -U cas -d patienttracking -q -v ON_ERROR_STOP=1 -f db/schema.sql -f db/sample.sql
+    PGPASSWORD=cas PGOPTIONS='-c client_min_messages=warning' psql -h 127.0.0.1 -U cas -d patienttracking -q -v ON_ERROR_STOP=1 -f db/schema.sql -f db/sample.sql
 }
 
 stop() {
