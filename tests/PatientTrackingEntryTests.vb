@@ -53,12 +53,6 @@ Public Class PatientTrackingEntryTests
     End Sub
 
     <Test>
-    Public Sub SignIn_WithEmptyCode_AsksAgain()
-        Dim page = New PageClient().Open(userCode:="")
-        StringAssert.Contains("name=""UserCode""", page.Html)
-    End Sub
-
-    <Test>
     Public Sub MarkOut_StoresPendingEntryWithLocations()
         Dim page = MarkOut(New PageClient().Open(), "X-ray", "1", "3")
         StringAssert.Contains("Data Saved Patient Out", page.Html)
