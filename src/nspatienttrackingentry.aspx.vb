@@ -75,26 +75,26 @@ Partial Class NS_NSPatientTrackingEntry
             Dim objGenFun As New GenFunction
             divLbl_AdmitDate.InnerText = objGenFun.GetDateString(CDate(dtInPatientInfo.Rows(0)("AdmitDate")), "dd/MM/yyyy hh:mm:ss tt")
             Dim sPatientAge As String = "<span>"
-            sPatientAge = sPatientAge & dtInPatientInfo.Rows(0)("Gender") + "/ "
-            If Not IsDBNull(dtInPatientInfo.Rows(0)("YearAge")) And dtInPatientInfo.Rows(0)("YearAge") > 0 Then
+            sPatientAge = sPatientAge & HttpUtility.HtmlEncode(Convert.ToString(dtInPatientInfo.Rows(0)("Gender"))) + "/ "
+            If Not IsDBNull(dtInPatientInfo.Rows(0)("YearAge")) AndAlso dtInPatientInfo.Rows(0)("YearAge") > 0 Then
                 If sPatientAge <> "" Then sPatientAge = sPatientAge & ""
                 sPatientAge = sPatientAge & dtInPatientInfo.Rows(0)("YearAge").ToString() & "Y "
             End If
-            If Not IsDBNull(dtInPatientInfo.Rows(0)("MonthAge")) And dtInPatientInfo.Rows(0)("MonthAge") > 0 Then
+            If Not IsDBNull(dtInPatientInfo.Rows(0)("MonthAge")) AndAlso dtInPatientInfo.Rows(0)("MonthAge") > 0 Then
                 If sPatientAge <> "" Then sPatientAge = sPatientAge & ""
                 sPatientAge = sPatientAge & dtInPatientInfo.Rows(0)("MonthAge").ToString() & "M "
             End If
-            If Not IsDBNull(dtInPatientInfo.Rows(0)("DayAge")) And dtInPatientInfo.Rows(0)("DayAge") > 0 Then
+            If Not IsDBNull(dtInPatientInfo.Rows(0)("DayAge")) AndAlso dtInPatientInfo.Rows(0)("DayAge") > 0 Then
                 If sPatientAge <> "" Then sPatientAge = sPatientAge & ""
                 sPatientAge = sPatientAge & dtInPatientInfo.Rows(0)("DayAge").ToString() & "D"
             End If
             sPatientAge = sPatientAge & "</span>"
             If Not IsDBNull(dtInPatientInfo.Rows(0)("PatientName")) Then
-                divLbl_PatientName.InnerHtml = dtInPatientInfo.Rows(0)("PatientName") & ",    " & sPatientAge
+                divLbl_PatientName.InnerHtml = HttpUtility.HtmlEncode(Convert.ToString(dtInPatientInfo.Rows(0)("PatientName"))) & ",    " & sPatientAge
             Else
                 divLbl_PatientName.InnerHtml = ""
             End If
-            divLbl_PatientName.InnerHtml = dtInPatientInfo.Rows(0)("PatientName") & ",    " & sPatientAge
+            divLbl_PatientName.InnerHtml = HttpUtility.HtmlEncode(Convert.ToString(dtInPatientInfo.Rows(0)("PatientName"))) & ",    " & sPatientAge
             divLbl_NursingStation.InnerText = dtInPatientInfo.Rows(0)("NursingStation")
             divLbl_RoomType.InnerText = dtInPatientInfo.Rows(0)("RoomType")
             If Not IsDBNull(dtInPatientInfo.Rows(0)("RMC_DESC")) Then
@@ -109,6 +109,7 @@ Partial Class NS_NSPatientTrackingEntry
         Catch ex As Exception
             Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            Throw
         End Try
     End Sub
 

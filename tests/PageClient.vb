@@ -8,19 +8,24 @@ Public Class PageClient
     Public Shared ReadOnly DateFormat As String = "dd/MM/yyyy hh:mm:ss tt"
 
     Private ReadOnly _client As New HttpClient(New HttpClientHandler With {.CookieContainer = New CookieContainer()})
+    Private _pageUrl As String = PageUrl
     Public Property Html As String
+    Public Property Status As HttpStatusCode
 
     Public Shared Function FormatDate(ByVal dDate As DateTime) As String
         Return dDate.ToString(DateFormat, New CultureInfo("en-US"))
     End Function
 
-    Public Function Open(Optional ByVal userCode As String = "nurse1") As PageClient
-        Dim response = _client.GetAsync(PageUrl).Result
+    Public Function Open(Optional ByVal userCode As String = "nurse1", Optional ByVal ipNo As String = "IP0001") As PageClient
+        _pageUrl = PageUrl.Replace("IP0001", ipNo)
+        Dim response = _client.GetAsync(_pageUrl).Result
         Html = response.Content.ReadAsStringAsync().Result
         If userCode IsNot Nothing Then
             Dim form As New FormUrlEncodedContent({New KeyValuePair(Of String, String)("UserCode", userCode)})
-            Html = _client.PostAsync(response.RequestMessage.RequestUri, form).Result.Content.ReadAsStringAsync().Result
+            response = _client.PostAsync(response.RequestMessage.RequestUri, form).Result
+            Html = response.Content.ReadAsStringAsync().Result
         End If
+        Status = response.StatusCode
         Return Me
     End Function
 
@@ -37,7 +42,7 @@ Public Class PageClient
             If changes(i + 1) Is Nothing Then fields.Remove(name) Else fields(name) = changes(i + 1)
         Next
         fields(button) = Regex.Match(Html, "name=""" & button & """ value=""([^""]*)""").Groups(1).Value
-        Html = _client.PostAsync(PageUrl, New FormUrlEncodedContent(fields)).Result.Content.ReadAsStringAsync().Result
+        Html = _client.PostAsync(_pageUrl, New FormUrlEncodedContent(fields)).Result.Content.ReadAsStringAsync().Result
         Return Me
     End Function
 

@@ -53,6 +53,27 @@ Public Class PatientTrackingEntryTests
     End Sub
 
     <Test>
+    Public Sub OpenPage_NameWithMarkupAndAgePartlyUnknown_ShowsNameAsTextAndTheRest()
+        Database.Query("DELETE FROM in_patient WHERE ip_no = 'IP0002'; INSERT INTO in_patient VALUES ('IP0002', 'Baby <Twin 1>', 'M', NULL, 3, NULL, " &
+                       "'2026-12-12 10:00', 'NS 1 - Nursery', 'Neonatal', NULL, 'C-3', 'BED003', 'DOC02', 'Mary Joseph')")
+        Try
+            Dim page = New PageClient().Open(ipNo:="IP0002")
+            StringAssert.Contains(">Baby &lt;Twin 1&gt;,    <span>M/ 3M </span></div>", page.Html)
+            StringAssert.Contains(">Dr. Mary Joseph</div>", page.Html)
+            Assert.That(page.Fields()("hdnBedCode"), [Is].EqualTo("BED003"))
+        Finally
+            Database.Query("DELETE FROM in_patient WHERE ip_no = 'IP0002'")
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub OpenPage_ForUnknownPatient_FailsInsteadOfOfferingAnEmptyForm()
+        Dim page = New PageClient().Open(ipNo:="IP9999")
+        Assert.That(page.Status, [Is].EqualTo(HttpStatusCode.InternalServerError))
+        StringAssert.DoesNotContain("btSave", page.Html)
+    End Sub
+
+    <Test>
     Public Sub MarkOut_StoresPendingEntryWithLocations()
         Dim page = MarkOut(New PageClient().Open(), "X-ray", "1", "3")
         StringAssert.Contains("Data Saved Patient Out", page.Html)
