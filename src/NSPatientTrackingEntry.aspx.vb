@@ -24,9 +24,8 @@ Partial Class NS_NSPatientTrackingEntry
     Public Sub FillRepeaterShiftList()
         Dim _NSPatientTrackingEntryBLL As New NSPatientTrackingEntryBLL()
         Dim _NSPatientTrackingEntryDto As New NSPatientTrackingEntryDto()
-        Dim dtPatientTrackingList As New DataTable
         _NSPatientTrackingEntryDto.IpNo = hdnInpatNo.Value
-        dtPatientTrackingList = _NSPatientTrackingEntryBLL.GetDtPatientShiftMast(_NSPatientTrackingEntryDto)
+        Dim dtPatientTrackingList As DataTable = _NSPatientTrackingEntryBLL.GetDtPatientShiftMast(_NSPatientTrackingEntryDto)
         rptrPatTrackingList.DataSource = dtPatientTrackingList
         rptrPatTrackingList.DataBind()
     End Sub
@@ -67,25 +66,20 @@ Partial Class NS_NSPatientTrackingEntry
     Private Sub LoadInPatientInfo()
         Try
             Dim _InPatientBLL As New InPatientBLL()
-            Dim dtInPatientInfo As New DataTable()
-            dtInPatientInfo = _InPatientBLL.GetInPatientInfo(Request.QueryString("IpNo").ToString())
+            Dim dtInPatientInfo As DataTable = _InPatientBLL.GetInPatientInfo(Request.QueryString("IpNo").ToString())
             divLbl_pId.InnerText = Request.QueryString("Pt_No").ToString()
             divLbl_IpNo.InnerText = Request.QueryString("IpNo").ToString()
             hdnInpatNo.Value = Request.QueryString("IpNo").ToString()
-            Dim objGenFun As New GenFunction
-            divLbl_AdmitDate.InnerText = objGenFun.GetDateString(CDate(dtInPatientInfo.Rows(0)("AdmitDate")), "dd/MM/yyyy hh:mm:ss tt")
+            divLbl_AdmitDate.InnerText = _genFun.GetDateString(CDate(dtInPatientInfo.Rows(0)("AdmitDate")), "dd/MM/yyyy hh:mm:ss tt")
             Dim sPatientAge As String = "<span>"
             sPatientAge = sPatientAge & HttpUtility.HtmlEncode(Convert.ToString(dtInPatientInfo.Rows(0)("Gender"))) + "/ "
             If Not IsDBNull(dtInPatientInfo.Rows(0)("YearAge")) AndAlso dtInPatientInfo.Rows(0)("YearAge") > 0 Then
-                If sPatientAge <> "" Then sPatientAge = sPatientAge & ""
                 sPatientAge = sPatientAge & dtInPatientInfo.Rows(0)("YearAge").ToString() & "Y "
             End If
             If Not IsDBNull(dtInPatientInfo.Rows(0)("MonthAge")) AndAlso dtInPatientInfo.Rows(0)("MonthAge") > 0 Then
-                If sPatientAge <> "" Then sPatientAge = sPatientAge & ""
                 sPatientAge = sPatientAge & dtInPatientInfo.Rows(0)("MonthAge").ToString() & "M "
             End If
             If Not IsDBNull(dtInPatientInfo.Rows(0)("DayAge")) AndAlso dtInPatientInfo.Rows(0)("DayAge") > 0 Then
-                If sPatientAge <> "" Then sPatientAge = sPatientAge & ""
                 sPatientAge = sPatientAge & dtInPatientInfo.Rows(0)("DayAge").ToString() & "D"
             End If
             sPatientAge = sPatientAge & "</span>"
@@ -107,7 +101,6 @@ Partial Class NS_NSPatientTrackingEntry
             hdnDocNo.Value = dtInPatientInfo.Rows(0)("DoCode")
             div_DoctorName.InnerText = "Dr. " + dtInPatientInfo.Rows(0)("DoctorName")
         Catch ex As Exception
-            Dim _genFun As New GenFunction
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             Throw
         End Try
@@ -195,8 +188,8 @@ Partial Class NS_NSPatientTrackingEntry
                 _genFun.RunScript(Me, "ShowError('Warning','Please Select a location');", False)
                 Return False
             End If
-            Dim dPatientIn As DateTime
-            If Not _genFun.ConvertToDate(txtDateTimePatientOut.Value.ToString, dPatientIn, "dd/MM/yyyy hh:mm:ss tt") Then
+            Dim dPatientOut As DateTime
+            If Not _genFun.ConvertToDate(txtDateTimePatientOut.Value, dPatientOut, "dd/MM/yyyy hh:mm:ss tt") Then
                 _genFun.RunScript(Me, "ShowError('Warning','Invalid Date Format')", False)
                 Return False
             End If
@@ -217,13 +210,13 @@ Partial Class NS_NSPatientTrackingEntry
                 Return False
             End If
             Dim dPatientIn As DateTime
-            If Not _genFun.ConvertToDate(txtDateTimePatientIn.Value.ToString, dPatientIn, "dd/MM/yyyy hh:mm:ss tt") Then
+            If Not _genFun.ConvertToDate(txtDateTimePatientIn.Value, dPatientIn, "dd/MM/yyyy hh:mm:ss tt") Then
                 _genFun.RunScript(Me, "ShowError('Warning','Invalid Date Format')", False)
                 _genFun.RunScript(Me, "$('#hrefIn').click();", False)
                 Return False
             End If
             Dim dPatientOut As DateTime
-            _genFun.ConvertToDate(hdnDateTimePatientOut.Value.ToString, dPatientOut, "dd/MM/yyyy hh:mm:ss tt")
+            _genFun.ConvertToDate(hdnDateTimePatientOut.Value, dPatientOut, "dd/MM/yyyy hh:mm:ss tt")
             If DateTime.Compare(dPatientIn, dPatientOut) < 0 Then
                 _genFun.RunScript(Me, "ShowError('Warning','Patient In Date/Time Cannot be less then Patient Out Date/Time')", False)
                 _genFun.RunScript(Me, "$('#hrefIn').click();", False)
@@ -281,7 +274,7 @@ Partial Class NS_NSPatientTrackingEntry
             End If
 
         Else
-            If Not _genFun.ConvertToDate(txtDateTimePatientIn.Value, _NSPatientTrackingEntryDto.shiftMastInDate, "dd/MM/yyyy hh:mm:ss tt") Then
+            If Not _genFun.ConvertToDate(txtDateTimePatientIn.Value, _NSPatientTrackingEntryDto.ShiftMastInDate, "dd/MM/yyyy hh:mm:ss tt") Then
                 Return False
             End If
             _NSPatientTrackingEntryDto.ShiftMastInOutStatus = "A"c
